@@ -108,12 +108,17 @@ Public Class BinSizeForm
 
 
         Dim i As Integer
+        ' Under Mono a bound grid drops the last of the rows added to its table, so the rows are
+        ' added while it is unbound.
+        Me.grdBinSize.DataSource = Nothing
         Me.table.Rows.Clear()
         Dim binEnd As Integer = 0.0
         For i = 0 To numBins - 1
             Me.table.Rows.Add(binEnd + newBinSize / 2, newBinSize, binEnd + newBinSize)
             binEnd = binEnd + newBinSize
         Next
+        Me.grdBinSize.DataSource = Me.table
+        Me.grdBinSize.Columns(2).ReadOnly = True
 
         Me.updateUI()
 
@@ -186,8 +191,10 @@ Public Class BinSizeForm
             While binBoundries(count) < newUpperBound And count < oldBins.Count - 1
                 count += 1
             End While
-            Dim fraction As Single = (newUpperBound - binBoundries(count)) * (cdf(count + 1) - cdf(count)) / (binBoundries(count + 1) - binBoundries(count))
-            newBins(i).PercentageVolume = cdf(count) + fraction
+            ' newUpperBound lies between binBoundries(count - 1) and binBoundries(count); past the
+            ' last old bound the cdf stays at its end.
+            Dim fraction As Single = (Math.Min(newUpperBound, binBoundries(count)) - binBoundries(count - 1)) * (cdf(count) - cdf(count - 1)) / (binBoundries(count) - binBoundries(count - 1))
+            newBins(i).PercentageVolume = cdf(count - 1) + fraction
             i += 1
         End While
         'finds the pdf from the cdf

@@ -220,14 +220,16 @@ Partial Public Class MainForm
 
     Private Sub saveOutputFiles(ByVal filename As String)
         'Save all of the outputs from the last simulation to the supplied filename
-        filename = Path.GetFileNameWithoutExtension(filename)
+        ' The files go into the folder chosen in the dialog, which need not be the current one.
+        Dim folder As String = Path.GetDirectoryName(filename)
+        filename = Path.Combine(folder, Path.GetFileNameWithoutExtension(filename))
         saveOutput(filename & " output.txt")
         saveVerticalProfile(filename & " vert_profile.txt")
         ' This writes the XML input dataset under a .txt name.
         saveInputs(filename & " inputs.txt")
-        ' The name is fixed and the file is opened for append, so each save adds one row to the
-        ' same ground.txt.
-        saveGround("ground.txt")
+        ' The name is fixed and the file is opened for append, so each save into a folder adds one
+        ' row to its ground.txt.
+        saveGround(Path.Combine(folder, "ground.txt"))
     End Sub
 
 

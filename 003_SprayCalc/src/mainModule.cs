@@ -86,6 +86,37 @@ internal sealed partial class mainModule
     }
 
     /**
+     * Reads the header line of the variants file, comma-separated field names, and pairs
+     *  each field with the part of the inputs that holds it, in column order.
+     */
+    private static KeyValuePair<System.Reflection.FieldInfo, object>[] varianceFields(
+        ref Tag.DriftModel.InputData inputs, ref string variantsFile)
+    {
+        string header;
+        using (StreamReader fsi = File.OpenText(variantsFile)) {
+            header = fsi.ReadLine();
+        }
+        object[] parts = { inputs.Model, inputs.Nozzle, inputs.Env, inputs.Profile };
+        string[] names = header.Split(',');
+        KeyValuePair<System.Reflection.FieldInfo, object>[] Result =
+            new KeyValuePair<System.Reflection.FieldInfo, object>[names.Length];
+
+        for (int i = 0; i < names.Length; i++) {
+            System.Reflection.FieldInfo fieldData = null;
+            for (int p = 0; fieldData == null && p < parts.Length; p++) {
+                fieldData = findField(ref parts[p], names[i].Trim());
+                if (fieldData != null) {
+                    Result[i] = new KeyValuePair<System.Reflection.FieldInfo, object>(fieldData, parts[p]);
+                }
+            }
+            if (fieldData == null) {
+                throw new ApplicationException("Could not find field: " + names[i]);
+            }
+        }
+        return Result;
+    }
+
+    /**
      * Uses Xml name fetching to get initial input data.
      */
     private static Tag.DriftModel.InputData fetchInputData(string filename)
