@@ -727,9 +727,10 @@ l2:
 
         If outputflag = 1 And midflag = 1 And stopflag = 0 Then
             ' When evaporation takes diam below the midpoint to the next smaller size, counts move
-            ' to that size. They are weighted by fracvol(ksize) / fracvol(kendsize), so the later
-            ' multiply by fracvol(kendsize) restores the original volume share.
-            If (diam < ((dropsize(kendsize) + dropsize(kendsize - 1)) / 2)) Then
+            ' to that size; below the first size there is none, so they stay in it. They are weighted
+            ' by fracvol(ksize) / fracvol(kendsize), so the later multiply by fracvol(kendsize)
+            ' restores the original volume share.
+            If kendsize > 1 And (diam < ((dropsize(kendsize) + dropsize(kendsize - 1)) / 2)) Then
                 kendsize = kendsize - 1
             End If
             If z <= envData.Ch * gamma And x < (envData.Nnozzles - 1) * envData.s Then

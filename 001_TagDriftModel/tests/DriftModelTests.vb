@@ -52,6 +52,27 @@ Public Class DriftModelTests
     End Sub
 
     <Fact>
+    Public Sub DropletsEvaporatingBelowHalfTheFirstSizeStayInTheFirstSize()
+        ' The first bin's midpoint (50 um) is over 2 * mds, so its droplets can shrink below half of it.
+        Dim nozzle As NozzleData = SmallNozzle()
+        nozzle.Bins.Clear()
+        nozzle.Bins.Add(New DropletBin(50, 20, 5))
+        nozzle.Bins.Add(New DropletBin(150, 40, 10))
+        nozzle.Bins.Add(New DropletBin(250, 40, 15))
+        Dim model As New DriftModel With {.dropmax = 40}
+        Dim profile As New VerticalProfile()
+        model.StartSimulation(nozzle, New Environment(), profile)
+        Dim vals(,) As Single = model.CalculateVerticalProfile()
+
+        Assert.True(vals(0, 0) > 0, "ground deposit under the boom")
+        For p As Integer = 1 To profile.np2
+            For h As Integer = 0 To profile.nh + 1
+                Assert.False(Single.IsNaN(vals(p, h)) Or Single.IsInfinity(vals(p, h)), $"pole {p}, height {h}")
+            Next
+        Next
+    End Sub
+
+    <Fact>
     Public Sub AreaProfileGivesVolumeAndMedianDiameterWhereSprayLanded()
         Dim model As DriftModel = SmallModel()
         Dim area As New AreaProfile With {.nh = 5, .nxvals = 10, .hint = 0.2F, .xint = 0.5F, .dist = 10}
