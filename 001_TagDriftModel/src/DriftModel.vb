@@ -631,7 +631,7 @@ l2:
         rand = True
 
         count2 = 0
-        Do While (outputflag = 1 And stopflag = 0) Or (outputflag = 2 And dropy < areaProfile.dist And zabove < envData.Ch * gamma And stopflag = 0)
+        Do While (outputflag = 1 And stopflag = 0) Or (outputflag = 2 And dropy < areaProfile.dist And zabove > envData.Ch * gamma And stopflag = 0)
             count2 += 1
             If midflag = 1 Then genh = envData.Ch
 
@@ -709,6 +709,8 @@ l2:
 
             End If
         Loop
+        ' The walk set Ustar for the surface under the droplet; the next droplet starts over the crop.
+        Ustar = 0.4 * envData.Ws3m / Math.Log((3 - 0.63 * envData.Ch) / (0.1 * envData.Ch))
     End Sub
 
     Private Sub add_all_nozzles()

@@ -74,7 +74,7 @@ Public Class DriftModelTests
 
     <Fact>
     Public Sub AreaProfileGivesVolumeAndMedianDiameterWhereSprayLanded()
-        Dim model As DriftModel = SmallModel()
+        Dim model As New DriftModel With {.dropmax = 40}
         Dim area As New AreaProfile With {.nh = 5, .nxvals = 10, .hint = 0.2F, .xint = 0.5F, .dist = 10}
         Dim vol(,) As Single = Nothing
         Dim d50(,) As Single = Nothing
@@ -86,6 +86,13 @@ Public Class DriftModelTests
         Assert.InRange(d50(0, 0), 40.0F, 400.0F)
         Assert.Equal(0.0F, vol(1, 1))
         Assert.Equal(0.0F, d50(1, 1))
+
+        ' Droplets leaving the nozzle box walk on over taller vegetation downwind; the next droplet
+        ' still starts in the wind over the crop, so what lands in the box is the same.
+        Dim landed As Single = vol(0, 0)
+        model.StartSimulation(SmallNozzle(), New Environment With {.Vh = 2, .Gh = 2}, area)
+        model.CalculateAreaProfile(vol, d50)
+        Assert.Equal(landed, vol(0, 0))
     End Sub
 
     <Fact>
