@@ -38,10 +38,11 @@ Public Class BinSizeForm
         Dim mid, end_, size As Integer
         mid = 0
         end_ = 0
-        size = CInt(Me.grdBinSize.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+        ' An empty cell reads as 0.
+        size = If(IsDBNull(Me.grdBinSize.Rows(e.RowIndex).Cells(e.ColumnIndex).Value), 0, CInt(Me.grdBinSize.Rows(e.RowIndex).Cells(e.ColumnIndex).Value))
         If e.RowIndex > 0 Then
-            mid = CInt(Me.grdBinSize.Rows(e.RowIndex - 1).Cells(0).Value)
-            end_ = CInt(Me.grdBinSize.Rows(e.RowIndex - 1).Cells(2).Value)
+            mid = If(IsDBNull(Me.grdBinSize.Rows(e.RowIndex - 1).Cells(0).Value), 0, CInt(Me.grdBinSize.Rows(e.RowIndex - 1).Cells(0).Value))
+            end_ = If(IsDBNull(Me.grdBinSize.Rows(e.RowIndex - 1).Cells(2).Value), 0, CInt(Me.grdBinSize.Rows(e.RowIndex - 1).Cells(2).Value))
         End If
 
         If e.ColumnIndex = 0 Then
@@ -55,10 +56,11 @@ Public Class BinSizeForm
                 ' The grid's last row is the new-row entry, so the next row is only updated when
                 ' it holds data.
                 If e.RowIndex + 1 < (Me.grdBinSize.Rows.Count - 1) Then
-                    Dim nextEnd As Integer = CInt(Me.grdBinSize.Rows(e.RowIndex + 1).Cells(2).Value)
+                    Dim nextEnd As Integer = If(IsDBNull(Me.grdBinSize.Rows(e.RowIndex + 1).Cells(2).Value), 0, CInt(Me.grdBinSize.Rows(e.RowIndex + 1).Cells(2).Value))
                     ' The next row keeps its end, so its midpoint is re-centred between this row's
-                    ' new end and that end.
+                    ' new end and that end, and its size spans the two.
                     Me.grdBinSize.Rows(e.RowIndex + 1).Cells(0).Value = end_ + (nextEnd - end_) / 2
+                    Me.grdBinSize.Rows(e.RowIndex + 1).Cells(1).Value = nextEnd - end_
                 End If
             ElseIf Not IsDBNull(Me.grdBinSize.Rows(e.RowIndex).Cells(1).Value) Then
                 newSize = CInt(Me.grdBinSize.Rows(e.RowIndex).Cells(1).Value)
@@ -72,13 +74,14 @@ Public Class BinSizeForm
                 ' whole.
                 If size Mod 2 = 1 Then
                     size = size + 1
+                    Me.grdBinSize.Rows(e.RowIndex).Cells(1).Value = size
                 End If
                 Me.grdBinSize.Rows(e.RowIndex).Cells(2).Value = CInt(end_ + size)
                 Me.grdBinSize.Rows(e.RowIndex).Cells(0).Value = end_ + size / 2
                 ' Later rows keep their sizes and shift along the chain of ends; Rows.Count - 2
                 ' skips the new-row entry.
                 For i As Integer = e.RowIndex + 1 To Me.grdBinSize.Rows.Count - 2
-                    Dim currSize As Integer = CInt(Me.grdBinSize.Rows(i).Cells(1).Value)
+                    Dim currSize As Integer = If(IsDBNull(Me.grdBinSize.Rows(i).Cells(1).Value), 0, CInt(Me.grdBinSize.Rows(i).Cells(1).Value))
                     end_ = CInt(Me.grdBinSize.Rows(i - 1).Cells(2).Value)
                     Me.grdBinSize.Rows(i).Cells(0).Value = end_ + currSize / 2
                     Me.grdBinSize.Rows(i).Cells(2).Value = CInt(end_ + currSize)
@@ -221,7 +224,8 @@ Public Class BinSizeForm
             While count < oldBins.Count - 1 AndAlso newBins(i).Size > oldBins(count).Size
                 count += 1
             End While
-            If newBins(i).Size = oldBins(count).Size Then
+            ' Below the first old midpoint there is no smaller old bin, so its velocity is taken.
+            If newBins(i).Size = oldBins(count).Size Or count = 0 Then
                 newBins(i).MeanVelocity = oldBins(count).MeanVelocity
             Else
                 ' Linear between neighbouring old midpoints; velocities 2 at 10 and 4 at 20 give 3

@@ -160,7 +160,7 @@ Partial Public Class MainForm
         Me.updateControl(Me.nmbPsi, CSng(environment.psi * 180 / Math.PI))
         Me.updateControl(Me.nmbH, environment.h)
         Me.updateControl(Me.nmbCH, environment.Ch)
-        Me.updateControl(Me.nmbFs, environment.Fs * 3600 / 1000)  'now in (l/m2/h) from (m3/m2/s)
+        Me.updateControl(Me.nmbFs, environment.Fs * 3600 / 1000)  'now in (km/h) from (m/s)
         Me.updateControl(Me.nmbWs, environment.Ws3m)
         Me.updateControl(Me.nmbNozzles, environment.Nnozzles)
         Me.updateControl(Me.nmbVh, environment.Vh)
@@ -173,7 +173,7 @@ Partial Public Class MainForm
         environment.psi = (nmbPsi.Value * Math.PI) / 180.0
         environment.h = nmbH.Value
         environment.Ch = nmbCH.Value
-        environment.Fs = (nmbFs.Value * 1000) / 3600 'Now in m3/m2/s from l/m2/h
+        environment.Fs = (nmbFs.Value * 1000) / 3600 'Now in m/s from km/h
         environment.Ws3m = nmbWs.Value
         environment.Nnozzles = nmbNozzles.Value
         environment.Vh = nmbVh.Value

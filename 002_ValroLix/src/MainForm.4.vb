@@ -361,7 +361,8 @@ Partial Public Class MainForm
         Dim library As LibraryData
 
         ' The bins come from the saved library file of the selected nozzle, not from unsaved
-        ' edits.
+        ' edits; with no nozzle file selected there are none.
+        If Me.cmbNozzleFile.SelectedIndex < 0 Then Return
         file = Path.Combine(libraryDirectory, cmbNozzleFile.SelectedItem.ToString + ".taglib")
         library = LibraryData.Open(file)
 

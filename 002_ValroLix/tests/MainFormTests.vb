@@ -211,6 +211,40 @@ Public Class MainFormTests
             Assert.Equal(1.775F, rows(0)(1), 4)
             Assert.Equal(4.9F, rows(0)(2), 4)
             Assert.Equal(100.0F, rows.Sum(Function(r) r(1)), 3)
+
+            ' Bins of 10 um: the first midpoint, 5 um, lies below the old first one (20 um) and
+            ' takes its velocity.
+            Answer(Function(open As Form)
+                       If TypeOf open IsNot BinSizeForm Then Return False
+                       Dim bins As BinSizeForm = CType(open, BinSizeForm)
+                       bins.nmbBins.Value = 10
+                       bins.btnGenerate.PerformClick()
+                       CType(If(bins.btnUse.Enabled, bins.btnUse, bins.btnClose), Button).PerformClick()
+                       Return True
+                   End Function)
+            form.btnBinSize.PerformClick()
+            Assert.Equal("5" & ControlChars.Tab & "0.135" & ControlChars.Tab & "4.6", form.lstDropsizes.Items(0))
+
+            ' With no nozzle file selected there are no bins to change.
+            form.cmbNozzleFile.SelectedIndex = -1
+            form.btnBinSize.PerformClick()
+            Assert.Equal("5" & ControlChars.Tab & "0.135" & ControlChars.Tab & "4.6", form.lstDropsizes.Items(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BinSizeEditAfterAnEmptyEndStartsTheBinAtZero()
+        Using bins As New BinSizeForm(New List(Of DropletBin) From {New DropletBin(20, 40, 4), New DropletBin(60, 60, 6)})
+            bins.Show()
+            bins.nmbBins.Value = 40
+            bins.btnGenerate.PerformClick()
+            Dim grid As DataGridView = bins.grdBinSize
+            grid.Rows(0).Cells(2).Value = DBNull.Value
+            grid.CurrentCell = grid.Rows(1).Cells(1)
+            grid.BeginEdit(True)
+            grid.EndEdit()
+            Assert.Equal(20, grid.Rows(1).Cells(0).Value)
+            Assert.Equal(40, grid.Rows(1).Cells(2).Value)
         End Using
     End Sub
 
