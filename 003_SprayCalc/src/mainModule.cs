@@ -22,10 +22,13 @@ internal sealed partial class mainModule
         // Verify arguments
         if (cmdArgs.Length != 3) {
             Console.WriteLine("Usage: SprayCalc <inputs.taginp> <variants.csv> <output.csv>");
+            Result = 1;
         } else if (!File.Exists(cmdArgs[0])) {
             Console.WriteLine("Could not find input file : " + cmdArgs[0]);
+            Result = 1;
         } else if (!File.Exists(cmdArgs[1])) {
             Console.WriteLine("Could not find variants file : " + cmdArgs[1]);
+            Result = 1;
         } else {
             Tag.DriftModel.DriftModel simulator;
             Tag.DriftModel.InputData inputDefaults;
@@ -64,9 +67,10 @@ internal sealed partial class mainModule
                 // Any failure stops all remaining runs. Lines already written stay in the output
                 // file because the using blocks close the writer.
                 Console.WriteLine(ex.Message);
+                Result = 1;
             }
         }
-        // Result is never changed, so the exit code is 0 even after an error.
+        // The exit code is 1 after any error, 0 when every row ran.
         return Result;
     }
 
@@ -135,7 +139,7 @@ internal sealed partial class mainModule
         if (Result.Model == null || Result.Nozzle == null) {
             if (Result.Library == null) {
                 // Invalid inputs file was provided.
-                Result = null;
+                throw new ApplicationException("Invalid input file : " + filename);
             } else {
                 di = new DirectoryInfo(Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
                 // The executable is expected to sit two folders below the root that holds the
@@ -180,10 +184,9 @@ internal sealed partial class mainModule
                 fieldData = variants[i-1].Key;
                 modifiedData = variants[i-1].Value;
                 if (fieldData.FieldType.Equals(typeof(float))) {
-                    // Only float and int fields can be varied. float.Parse follows the current
-                    // culture, and because values are split on commas, a culture that uses a
-                    // decimal comma breaks them.
-                    fieldData.SetValue(modifiedData, float.Parse(data[i-1]));
+                    // Only float and int fields can be varied. Values are split on commas, so they
+                    // are read with a decimal point whatever the culture.
+                    fieldData.SetValue(modifiedData, float.Parse(data[i-1], System.Globalization.CultureInfo.InvariantCulture));
                 } else if (fieldData.FieldType.Equals(typeof(int))) {
                     fieldData.SetValue(modifiedData, int.Parse(data[i-1]));
                 } else {
@@ -200,7 +203,7 @@ internal sealed partial class mainModule
         // GetUpperBound is inclusive. Row 0 is skipped and only column 0 is written: with bounds
         // 0..10, the values vol[1,0] to vol[10,0] are written as 10 comma-separated fields.
         for (short k = 1; k <= vol.GetUpperBound(0); k++) {
-            fs.Write(vol[k, 0]);
+            fs.Write(vol[k, 0].ToString(System.Globalization.CultureInfo.InvariantCulture));
             if (k < vol.GetUpperBound(0)) {
                 fs.Write(",");
             }
