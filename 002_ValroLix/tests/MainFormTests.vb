@@ -194,15 +194,19 @@ Public Class MainFormTests
     Public Sub BinSizeDialogReplacesTheBinsFromTheCumulativeCurve()
         Using form As New MainForm()
             form.Show()
-            Answer(Function(open As Form)
-                       If TypeOf open IsNot BinSizeForm Then Return False
-                       Dim bins As BinSizeForm = CType(open, BinSizeForm)
-                       bins.nmbBins.Value = 60
-                       bins.btnGenerate.PerformClick()
-                       CType(If(bins.btnUse.Enabled, bins.btnUse, bins.btnClose), Button).PerformClick()
-                       Return True
-                   End Function)
-            form.btnBinSize.PerformClick()
+            ' Opens the bin dialog, generates bins of the given width and uses them.
+            Dim useBinsOf = Sub(width As Integer)
+                                Answer(Function(open As Form)
+                                           If TypeOf open IsNot BinSizeForm Then Return False
+                                           Dim bins As BinSizeForm = CType(open, BinSizeForm)
+                                           bins.nmbBins.Value = width
+                                           bins.btnGenerate.PerformClick()
+                                           CType(If(bins.btnUse.Enabled, bins.btnUse, bins.btnClose), Button).PerformClick()
+                                           Return True
+                                       End Function)
+                                form.btnBinSize.PerformClick()
+                            End Sub
+            useBinsOf(60)
             Dim rows = form.lstDropsizes.Items.Cast(Of String).Select(Function(item) item.Split(ControlChars.Tab).Select(Function(v) Single.Parse(v)).ToArray()).ToArray()
             ' Bins of 60 um from 0 to 600; the one past the old spectrum's end holds nothing and goes.
             Assert.Equal(10, rows.Length)
@@ -214,15 +218,7 @@ Public Class MainFormTests
 
             ' Bins of 10 um: the first midpoint, 5 um, lies below the old first one (20 um) and
             ' takes its velocity.
-            Answer(Function(open As Form)
-                       If TypeOf open IsNot BinSizeForm Then Return False
-                       Dim bins As BinSizeForm = CType(open, BinSizeForm)
-                       bins.nmbBins.Value = 10
-                       bins.btnGenerate.PerformClick()
-                       CType(If(bins.btnUse.Enabled, bins.btnUse, bins.btnClose), Button).PerformClick()
-                       Return True
-                   End Function)
-            form.btnBinSize.PerformClick()
+            useBinsOf(10)
             Assert.Equal("5" & ControlChars.Tab & "0.135" & ControlChars.Tab & "4.6", form.lstDropsizes.Items(0))
 
             ' With no nozzle file selected there are no bins to change.
