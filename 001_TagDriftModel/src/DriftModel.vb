@@ -139,7 +139,7 @@ Public Class DriftModel
             ' twice.
             If whchnozdisp <> 1 Then
                 If y >= 0 Then
-                    If whchnozdisp = 3 Then GoTo l2
+                    If whchnozdisp = 3 Then GoTo sumVelocities
                     q = x - envData.s * Math.Cos(envData.psi)
                     R = y - envData.s * Math.Sin(envData.psi)
                 End If
@@ -160,7 +160,7 @@ Public Class DriftModel
                     vrl = vql * Math.Cos(prev * 0.62)
                     vr = vql * Math.Sin(prev * 0.62)
             End If
-l2:
+sumVelocities:
             Vztot = vq1 + vrl
             Vxtot = vr1 + vr
             Vytot = 0.0
@@ -171,13 +171,13 @@ l2:
     End Sub
 
     Private Sub calcwind(ByVal z As Single, ByVal veght As Single)
-        Dim canopy_speed, vstar As Single
-        canopy_speed = 3.0
+        Dim attenuation, vstar As Single
+        attenuation = 3.0
         ' The two branches nearly meet at the canopy top: below gives 1.3 / 0.4 = 3.25 Ustar,
         ' above gives ln(3.7) / 0.4, about 3.27 Ustar. At z = 0 the inner profile gives zero.
         vstar = Ustar * 1.3 / 0.4
         If z < veght Then
-            Ws = vstar * (Math.Sinh(canopy_speed * z / veght) / Math.Sinh(canopy_speed)) ^ 0.5
+            Ws = vstar * (Math.Sinh(attenuation * z / veght) / Math.Sinh(attenuation)) ^ 0.5
         Else
             Ws = Ustar / 0.4 * Math.Log((z - 0.63 * veght) / (0.1 * veght))
         End If
@@ -737,7 +737,7 @@ l2:
             End If
             If z <= envData.Ch * gamma And x < (envData.Nnozzles - 1) * envData.s Then
                 linef(0, 0, kendsize) = linef(0, 0, kendsize) + fracvol(ksize) / fracvol(kendsize)
-                GoTo l1
+                Exit Sub
             End If
             If z < (maxsh + hint / 2) Then
                 ' Int floors, so bin k spans (k - 0.5) to (k + 0.5) hint, and z below hint / 2
@@ -753,7 +753,7 @@ l2:
                 If x > polef(kpole) Then
                     pflag = kpole
                     linef(khbin, kpole, kendsize) = linef(khbin, kpole, kendsize) + fracvol(ksize) / fracvol(kendsize)
-                    GoTo l1
+                    Exit Sub
                 End If
             Next
         End If
@@ -761,7 +761,7 @@ l2:
             If z <= genh * gamma Then
                 If x < pole(1) - paper / 2 Then
                     If sumflag = 1 Then
-                        line(0, 0, ksize) = line(0, 0, ksize) + (linef(khbinf, vertProfile.np, ksize) * 2 / CSng(dropmax))
+                        line(0, 0, ksize) = line(0, 0, ksize) + (linef(khbinf, vertProfile.np, ksize) * 2 / dropmax)
                     Else
                         line(0, 0, ksize) = line(0, 0, ksize) + 1
                     End If
@@ -791,7 +791,7 @@ l2:
                     If x >= pole(kpole) Then
                         pflag = kpole
                         If sumflag = 1 Then
-                            line(khbin, kpole, ksize) = line(khbin, kpole, ksize) + (linef(khbinf, vertProfile.np, ksize) * 2.0 / CSng(dropmax))
+                            line(khbin, kpole, ksize) = line(khbin, kpole, ksize) + (linef(khbinf, vertProfile.np, ksize) * 2.0 / dropmax)
                             Exit For
                         Else
                             line(khbin, kpole, ksize) = line(khbin, kpole, ksize) + 1
@@ -804,7 +804,6 @@ l2:
             End If
         End If
 
-l1:
     End Sub
 
     Public Function CalculateVerticalProfile() As Single(,)

@@ -48,10 +48,10 @@ Public Class BinSizeForm
         If e.ColumnIndex = 0 Then
             ' The midpoint sits halfway across the bin, so width is twice its distance from the
             ' previous end; end 20 and mid 25 give size 10, end 30.
-            Dim newSize As Integer = CInt((size - end_) * 2)
+            Dim newSize As Integer = (size - end_) * 2
             If newSize >= MinBinSize Then
                 Me.grdBinSize.Rows(e.RowIndex).Cells(1).Value = newSize
-                Me.grdBinSize.Rows(e.RowIndex).Cells(2).Value = CInt(end_ + newSize)
+                Me.grdBinSize.Rows(e.RowIndex).Cells(2).Value = end_ + newSize
                 end_ = CInt(Me.grdBinSize.Rows(e.RowIndex).Cells(2).Value)
                 ' The grid's last row is the new-row entry, so the next row is only updated when
                 ' it holds data.
@@ -76,7 +76,7 @@ Public Class BinSizeForm
                     size = size + 1
                     Me.grdBinSize.Rows(e.RowIndex).Cells(1).Value = size
                 End If
-                Me.grdBinSize.Rows(e.RowIndex).Cells(2).Value = CInt(end_ + size)
+                Me.grdBinSize.Rows(e.RowIndex).Cells(2).Value = end_ + size
                 Me.grdBinSize.Rows(e.RowIndex).Cells(0).Value = end_ + size / 2
                 ' Later rows keep their sizes and shift along the chain of ends; Rows.Count - 2
                 ' skips the new-row entry.
@@ -84,11 +84,11 @@ Public Class BinSizeForm
                     Dim currSize As Integer = If(IsDBNull(Me.grdBinSize.Rows(i).Cells(1).Value), 0, CInt(Me.grdBinSize.Rows(i).Cells(1).Value))
                     end_ = CInt(Me.grdBinSize.Rows(i - 1).Cells(2).Value)
                     Me.grdBinSize.Rows(i).Cells(0).Value = end_ + currSize / 2
-                    Me.grdBinSize.Rows(i).Cells(2).Value = CInt(end_ + currSize)
+                    Me.grdBinSize.Rows(i).Cells(2).Value = end_ + currSize
                 Next
             ElseIf Not IsDBNull(Me.grdBinSize.Rows(e.RowIndex).Cells(0).Value) Then
                 mid = CInt(Me.grdBinSize.Rows(e.RowIndex).Cells(0).Value)
-                Me.grdBinSize.Rows(e.RowIndex).Cells(1).Value = CInt((mid - end_) * 2)
+                Me.grdBinSize.Rows(e.RowIndex).Cells(1).Value = (mid - end_) * 2
             Else
                 Me.grdBinSize.Rows(e.RowIndex).Cells(1).Value = DBNull.Value
 
@@ -115,7 +115,7 @@ Public Class BinSizeForm
         ' added while it is unbound.
         Me.grdBinSize.DataSource = Nothing
         Me.table.Rows.Clear()
-        Dim binEnd As Integer = 0.0
+        Dim binEnd As Integer = 0
         For i = 0 To numBins - 1
             Me.table.Rows.Add(binEnd + newBinSize / 2, newBinSize, binEnd + newBinSize)
             binEnd = binEnd + newBinSize

@@ -1,7 +1,5 @@
 Imports System
 Imports System.IO
-Imports System.Array
-Imports System.StringSplitOptions
 
 Imports System.Xml
 Imports System.Xml.Serialization

@@ -15,7 +15,7 @@ Partial Public Class MainForm
 
     ' Save the current file
     Private Sub SaveFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveParametersMenuItem.Click, btnSaveModel.Click, btnSaveNoz.Click, btnSaveEnv.Click, btnSaveOut.Click, btnSaveSim.Click
-        Dim outputPath As Xml.Serialization.XmlSerializer
+        Dim xmlSer As Xml.Serialization.XmlSerializer
         Dim result As DialogResult
 
         ' The name is cleared so a file picked on another tab is not offered again.
@@ -28,12 +28,12 @@ Partial Public Class MainForm
             If result = vbOK Then
                 ' Open the file
                 Using output As FileStream = File.Open(saveFile.FileName, FileMode.Create)
-                    outputPath = New Xml.Serialization.XmlSerializer(GetType(DriftModel))
+                    xmlSer = New Xml.Serialization.XmlSerializer(GetType(DriftModel))
                     ' The object is refreshed from the controls first, so the file matches what is
                     ' on screen.
                     UpdateModelFromUI()
                     ' Write the file
-                    outputPath.Serialize(output, model)
+                    xmlSer.Serialize(output, model)
                     output.Close()
                 End Using
             End If
@@ -46,10 +46,10 @@ Partial Public Class MainForm
             If result = vbOK Then
                 ' Open the file
                 Using output As FileStream = File.Open(saveFile.FileName, FileMode.Create)
-                    outputPath = New Xml.Serialization.XmlSerializer(GetType(NozzleData))
+                    xmlSer = New Xml.Serialization.XmlSerializer(GetType(NozzleData))
                     UpdateNozzleFromUI()
                     ' Write the file
-                    outputPath.Serialize(output, nozzle)
+                    xmlSer.Serialize(output, nozzle)
                     output.Close()
                 End Using
             End If
@@ -61,10 +61,10 @@ Partial Public Class MainForm
             If result = vbOK Then
                 ' Open the file
                 Using output As FileStream = File.Open(saveFile.FileName, FileMode.Create)
-                    outputPath = New Xml.Serialization.XmlSerializer(GetType(Environment))
+                    xmlSer = New Xml.Serialization.XmlSerializer(GetType(Environment))
                     UpdateEnvironmentFromUI()
                     ' Write the file
-                    outputPath.Serialize(output, environment)
+                    xmlSer.Serialize(output, environment)
                     output.Close()
                 End Using
             End If
@@ -77,10 +77,10 @@ Partial Public Class MainForm
                 ' Open the file
                 Using output As FileStream = _
                      File.Open(saveFile.FileName, FileMode.Create)
-                    outputPath = New Xml.Serialization.XmlSerializer(GetType(VerticalProfile))
+                    xmlSer = New Xml.Serialization.XmlSerializer(GetType(VerticalProfile))
                     UpdateVerticalProfileFromUI()
                     ' Write the file
-                    outputPath.Serialize(output, verticalOutput)
+                    xmlSer.Serialize(output, verticalOutput)
                     output.Close()
                 End Using
             End If

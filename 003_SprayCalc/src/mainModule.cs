@@ -35,7 +35,6 @@ internal sealed partial class mainModule
             KeyValuePair<System.Reflection.FieldInfo, object>[] variances;
             StreamReader variantsFilestream;
             StreamWriter resultsFilestream;
-            string lineData;
             float[,] volumeProfile;
 
             try {
@@ -45,7 +44,7 @@ internal sealed partial class mainModule
                 using (resultsFilestream = File.CreateText(cmdArgs[2])) {
 
                     // Skip first line, just header.
-                    lineData = variantsFilestream.ReadLine();
+                    variantsFilestream.ReadLine();
 
                     // Perform all simulator runs.
                     while (!(variantsFilestream.EndOfStream)) {
@@ -166,11 +165,10 @@ internal sealed partial class mainModule
         ref KeyValuePair<System.Reflection.FieldInfo, object>[] variants)
     {
         // Start with reading.
-        string cdat, rd;
+        string cdat;
         // A blank line yields one empty column, so it fails the column count check unless exactly
         // one field varies.
         cdat = fsi.ReadLine();
-        rd = cdat;
         string[] data = cdat.Split(',');
         System.Reflection.FieldInfo fieldData;
         object modifiedData;
@@ -194,7 +192,7 @@ internal sealed partial class mainModule
                 }
             }
         } else {
-            throw new ApplicationException("Wrong number of inputs in line of input file:\r\n\t" + rd);
+            throw new ApplicationException("Wrong number of inputs in line of input file:\r\n\t" + cdat);
         }
     }
 
